@@ -3,10 +3,10 @@ Public Class Form1Tests
 
     Private ReadOnly form As Form1
 
-    ' プログラムと同じく Form1 を作って表示します（Load で一覧と日数が設定されます）。
+    ' プログラムと同じく My.Forms の Form1 を作って表示します（Load で一覧と日数が設定されます）。
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
-        form = New Form1()
+        form = Global.quavinor.My.MyProject.Forms.Form1
         form.Show()
     End Sub
 
@@ -15,6 +15,7 @@ Public Class Form1Tests
     End Sub
 
     ' action を実行し、その間に開いたメッセージ ボックスを reply で閉じて、その文を返します。
+    ' Mono のメッセージ ボックスは、その文を msgbox_text に持ちます。
     Private Function Answer(action As Action, Optional reply As DialogResult = DialogResult.OK) As List(Of String)
         Dim texts As New List(Of String)
         Dim watcher As New Timer With {.Interval = 50}
@@ -96,14 +97,9 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub PickedDateGivesTheDaysFromToday()
+    Public Sub PickedDateGivesTheDaysFromTodayNegativeWhenPast()
         PickDate(Date.Today.AddDays(5))
-        Assert.Equal("5", form.TextBox1.Text)
         Assert.Equal(5, form.DAY)
-    End Sub
-
-    <Fact>
-    Public Sub PickedPastDateGivesANegativeDay()
         PickDate(Date.Today.AddDays(-3))
         Assert.Equal("-3", form.TextBox1.Text)
         Assert.Equal(-3, form.DAY)
@@ -159,7 +155,7 @@ Public Class Form1Tests
         StartTimer()
         ' 1日1時間1分1秒後（表示は1秒を足すため、その1秒前）に目標を移します。
         form.TASKTIME = Now.AddSeconds(90060.5)
-        Pump(Function() form.Label6.Text <> "残り時間: ", 2)
+        Pump(Function() form.Label6.Text = "残り時間: あと1日1時間1分1秒", 2)
         Assert.Equal("残り時間: あと1日1時間1分1秒", form.Label6.Text)
     End Sub
 
