@@ -26,14 +26,15 @@ Public Class Form1
         ' past the last date a Date can hold.
         Dim DateLimit As Long = DateDiff("d", Now(), "9999/12/31 23:59:59")
         If DAY > DateLimit Then MsgBox("本アプリケーションが設定できる時刻はは9999/12/31の23:59:59までです。") : Exit Sub '指定できる日数制限
+        If DAY < 0 Then MsgBox("60秒以降の将来の時刻を指定してください") : Exit Sub '過去の日付（DateAddが最小の日付を下回らないように）
 
 
         PTDAY = DateAdd("d", DAY, dtToday)
         TASKTIME = PTDAY & " " & HOUR & "時" & MINUTE & "分" & SECOND & "秒"      ' 書式が不正だと例外が発生
 
         sDiff = DateDiff("s", Now, TASKTIME)
-        ' The target must be at least 60 seconds ahead. A past date, such as a negative DAY from
-        ' the calendar, is also rejected here.
+        ' The target must be at least 60 seconds ahead. A past time, such as an hour already gone
+        ' today, is also rejected here. A negative DAY from the calendar was rejected above.
         If sDiff > 59 Then      '最低60秒後
 
             TASKDAY = DateValue(PTDAY)
@@ -243,9 +244,10 @@ Public Class Form1
 
         Dim diffSec As Long = DateDiff("s", Now, TASKTIME)       ' 秒単位で差額計算
         ' One second is added so the countdown reads 1 second when 1 second is left. The task
-        ' fires when nDiff reaches 0, which is when Now is already 1 second past TASKTIME.
+        ' fires when nDiff reaches 0, which is when Now is already 1 second past TASKTIME. A late
+        ' tick or a sleep can pass that second, so nDiff stops at 0 rather than going below it.
         ' Math.Ceiling changes nothing here because diffSec is already whole.
-        Dim nDiff As Long = Math.Ceiling(CDec(diffSec)) + 1      ' 1秒少ないので差額に+1秒
+        Dim nDiff As Long = Math.Max(Math.Ceiling(CDec(diffSec)) + 1, 0)      ' 1秒少ないので差額に+1秒（過ぎていたら0）
 
         ' This splits nDiff into days, hours, minutes and seconds. For example, 90061 gives 1 day
         ' and 3661 left over, which is 1 hour, then 61 is 1 minute and 1 second.

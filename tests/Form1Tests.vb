@@ -174,6 +174,13 @@ Public Class Form1Tests
         Assert.False(form.Timer2.Enabled)
         Assert.True(form.Button1.Enabled)
         Assert.False(form.Button2.Enabled)
+        ' 遅れた Tick やスリープで 0 秒を過ぎていても、タスクは実行されます。
+        StartTimer()
+        form.TASKTIME = Now.AddSeconds(-5)
+        Pump(Function() form.Button1.Enabled, 5)
+        Pump(Function() IO.File.ReadAllLines(log).Length = 2, 5)
+        Assert.Equal("/c shutdown -r -t 0" & vbLf & "/c shutdown -r -t 0" & vbLf, IO.File.ReadAllText(log))
+        Assert.Equal("残り時間: あと0日0時間0分0秒", form.Label6.Text)
         IO.File.Delete(log)
     End Sub
 
