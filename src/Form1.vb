@@ -246,8 +246,7 @@ Public Class Form1
         ' One second is added so the countdown reads 1 second when 1 second is left. The task
         ' fires when nDiff reaches 0, which is when Now is already 1 second past TASKTIME. A late
         ' tick or a sleep can pass that second, so nDiff stops at 0 rather than going below it.
-        ' Math.Ceiling changes nothing here because diffSec is already whole.
-        Dim nDiff As Long = Math.Max(Math.Ceiling(CDec(diffSec)) + 1, 0)      ' 1秒少ないので差額に+1秒（過ぎていたら0）
+        Dim nDiff As Long = Math.Max(diffSec + 1, 0)      ' 1秒少ないので差額に+1秒（過ぎていたら0）
 
         ' This splits nDiff into days, hours, minutes and seconds. For example, 90061 gives 1 day
         ' and 3661 left over, which is 1 hour, then 61 is 1 minute and 1 second.
@@ -261,10 +260,7 @@ Public Class Form1
         restSec = restMin Mod 60
 
         sDiff = restSec
-        ' The whole text is used as a custom format string for PTDAY.ToString. Any date format
-        ' letters added to it would be replaced by parts of PTDAY.
-        Dim [rem] As String = PTDAY.ToString("あと" & dDiff & "日" & hDiff & "時間" & mDiff & "分" & sDiff & "秒")
-        Label6.Text = "残り時間: " & [rem]
+        Label6.Text = "残り時間: あと" & dDiff & "日" & hDiff & "時間" & mDiff & "分" & sDiff & "秒"
         ' The timer is stopped and Start is re-enabled before the command runs, so that later
         ' ticks do not start it again.
         If nDiff = 0 Then          ' 1秒以下の時にタスク実行
