@@ -20,8 +20,6 @@ Public Class Form1
     Public S_TASK As Integer
     Public S_DAY As Integer
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim sample As Date
-        sample = Now()
         ' This is the number of days left before 9999/12/31. Adding more days than this would go
         ' past the last date a Date can hold.
         Dim DateLimit As Long = DateDiff("d", Now(), "9999/12/31 23:59:59")
