@@ -49,7 +49,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub ComboBox2_Click(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub ComboBox2_Loaded(sender As Object, e As EventArgs) Handles Me.Load
         '//////////////////////Minute/////////////////////////////
         ComboBox2.Items.Add("0")
         ComboBox2.Items.Add("1")
@@ -122,7 +122,7 @@ Public Class Form1
         MINUTE = ComboBox2.SelectedIndex
     End Sub
 
-    Private Sub ComboBox3_Click(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub ComboBox3_Loaded(sender As Object, e As EventArgs) Handles Me.Load
         'SECOND
         ComboBox3.Items.Add("0")
         ComboBox3.Items.Add("1")
@@ -193,7 +193,7 @@ Public Class Form1
         SECOND = ComboBox3.SelectedIndex
     End Sub
 
-    Private Sub ComboBox_Click(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub ComboBox_Loaded(sender As Object, e As EventArgs) Handles Me.Load
         'HOUR
         ComboBox.Items.Add("0")
         ComboBox.Items.Add("1")
@@ -291,7 +291,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ComboBox1_Click(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub ComboBox1_Loaded(sender As Object, e As EventArgs) Handles Me.Load
         ComboBox1.Items.Add("シャットダウン")
         ComboBox1.Items.Add("再起動")
         ComboBox1.Items.Add("ログオフ")
